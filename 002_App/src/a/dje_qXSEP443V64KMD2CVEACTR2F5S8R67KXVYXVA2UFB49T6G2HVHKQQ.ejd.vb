@@ -1,0 +1,32 @@
+Imports System.Windows
+Imports System.Windows.Input
+
+Namespace a
+Partial Public NotInheritable Class dje_qXSEP443V64KMD2CVEACTR2F5S8R67KXVYXVA2UFB49T6G2HVHKQQ_ejd
+    Private Sub Window_Loaded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Me.Loaded
+        ' Runs on Loaded, when the named XAML controls already exist.
+        ShowAlert()
+    End Sub
+
+    Private Sub ShowAlert()
+
+    End Sub
+
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles btnClose.Click
+        Close()
+    End Sub
+
+    Private Sub btnCopy_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles btnCopy.Click
+
+    End Sub
+
+
+    Private mAltDown As Boolean = False
+    Private Sub Window_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Input.KeyEventArgs)
+        ' Reads the live modifier state, not e.Key, so each key press overwrites the flag, which
+        ' then stays unchanged until the next press.
+        Me.mAltDown = ((Keyboard.Modifiers And ModifierKeys.Alt) = ModifierKeys.Alt)
+    End Sub
+
+End Class
+End Namespace
