@@ -7,8 +7,8 @@ using Microsoft.VisualBasic.CompilerServices;
 [HideModuleName]
 internal sealed class SettingsAccessor
 {
-    internal static AFormFillerReloader.My.MySettings GetSettings()
+    internal static My.MySettings GetSettings()
     {
-        return AFormFillerReloader.My.MySettings.Default;
+        return My.MySettings.Default;
     }
 }
