@@ -31,6 +31,14 @@ Public NotInheritable Class EditCredential
         End If
     End Sub
 
+    ' Asks for the passwords again.
+    Private Sub ReqPwd()
+        txtNewPassword.Clear()
+        txtNewPasswordRepeat.Clear()
+        txtLoginPassword.Clear()
+        txtNewPassword.Focus()
+    End Sub
+
     Private Sub btnEndClick(sender As Object, e As RoutedEventArgs) Handles btnEnd.Click
         Close()
     End Sub

@@ -1,0 +1,5 @@
+''' <summary>
+''' Base of TypedNode; its callers need nothing from it.
+''' </summary>
+Friend MustInherit Class NodeBase
+End Class
