@@ -30,7 +30,7 @@ Friend Module AppGlobals
     ''' Shows the text for key in the alert window, as a modal dialog.
     ''' </summary>
     Public Sub WndMsg(key As String)
-        Dim alert As New a.dje_qXSEP443V64KMD2CVEACTR2F5S8R67KXVYXVA2UFB49T6G2HVHKQQ_ejd(MyResources(key))
+        Dim alert As New App.Windows.AlertWindow(MyResources(key))
         alert.ShowDialog()
     End Sub
 

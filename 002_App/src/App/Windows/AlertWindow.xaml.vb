@@ -1,8 +1,8 @@
 Imports System.Windows
 Imports System.Windows.Input
 
-Namespace a
-Partial Public NotInheritable Class dje_qXSEP443V64KMD2CVEACTR2F5S8R67KXVYXVA2UFB49T6G2HVHKQQ_ejd
+Namespace App.Windows
+Partial Public NotInheritable Class AlertWindow
     Private ReadOnly mMessage As String
 
     ' Opened with the text that the alert shows.
