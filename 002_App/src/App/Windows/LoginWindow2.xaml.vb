@@ -53,21 +53,22 @@ Namespace App.Windows
 
         ''' <summary>
         ''' KeyUp bubbles, so a key released inside PasswordInput runs this twice: once for the box
-        ''' and once for the window. That is harmless because UpdateLabels only reads flags.
+        ''' and once for the window. That is harmless because UpdateLabels only reads key states.
         ''' </summary>
         Private Sub Window_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs) Handles Me.KeyUp, PasswordInput.KeyUp
             Me.UpdateLabels()
         End Sub
 
         Private Sub UpdateLabels()
-            ' A nonzero flag 20 shows the warning, but a nonzero flag 144 hides the hint. Hidden
-            ' rather than Collapsed keeps each label's layout space, so the dialog does not shift.
-            If FeatureFlags.auy(20) <> 0 Then
+            ' A nonzero state of Caps Lock (20) shows the warning, but a nonzero state of Num Lock
+            ' (144) hides the hint. Hidden rather than Collapsed keeps each label's layout space, so
+            ' the dialog does not shift.
+            If NativeMethods.GetKeyState(20) <> 0 Then
                 Me.WarningLabel.Visibility = Visibility.Visible
             Else
                 Me.WarningLabel.Visibility = Visibility.Hidden
             End If
-            If FeatureFlags.auy(144) <> 0 Then
+            If NativeMethods.GetKeyState(144) <> 0 Then
                 Me.HintLabel.Visibility = Visibility.Hidden
             Else
                 Me.HintLabel.Visibility = Visibility.Visible
