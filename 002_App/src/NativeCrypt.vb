@@ -39,8 +39,7 @@ Friend Module NativeCrypt
     ''' </summary>
     Public Sub ThrowIfError(status As UInteger)
         If status <> 0UI Then
-            Dim code As UInteger = status
-            Throw New System.InvalidOperationException(code.ToString())
+            Throw New System.InvalidOperationException(status.ToString())
         End If
     End Sub
 

@@ -7,11 +7,11 @@ Friend Module XxteaCipher
     ''' The XXTEA mixing function. (p And 3) Xor e selects one of the four key words.
     ''' </summary>
     Private Function ComputeMix(sum As UInteger, y As UInteger, z As UInteger, p As Integer, e As UInteger, key As UInteger()) As UInteger
-        Return (((z >> 5) Xor (y << 2)) + ((y >> 3) Xor (z << 4))) Xor ((sum Xor y) + (key(CInt(CLng(p And 3) Xor e)) Xor z))
+        Return (((z >> 5) Xor (y << 2)) + ((y >> 3) Xor (z << 4))) Xor ((sum Xor y) + (key(CInt((p And 3) Xor e)) Xor z))
     End Function
 
     Public Sub EncryptInPlace(data As Byte(), offset As Integer, count As Integer, key As Byte())
-        If data.Length = 0 OrElse data.Length = 0 Then
+        If data.Length = 0 Then
             Return
         End If
         ' The cipher needs at least two whole words, so count must be a multiple of 4 and no less
@@ -38,9 +38,8 @@ Friend Module XxteaCipher
         If n < 1 Then
             Return
         End If
-        Dim sum As UInteger
+        Dim sum As UInteger = 0UI
         Dim z As UInteger = v(n)
-        sum = 0UI
         Dim y, updated As UInteger
         ' With k words there are 6 + 52 \ k rounds. Two words give 32 rounds, and 13 words give
         ' 10.
