@@ -34,14 +34,11 @@ public sealed class ReloaderForm : Form
         [MethodImpl(MethodImplOptions.Synchronized)]
         set
         {
-            EventHandler eventHandler = TickTimer_Tick;
-            Timer timer = tickTimer;
-            if ((null != timer))
-                timer.Tick -= eventHandler;
+            if (tickTimer != null)
+                tickTimer.Tick -= TickTimer_Tick;
             tickTimer = value;
-            timer = tickTimer;
-            if ((null != timer))
-                timer.Tick += eventHandler;
+            if (tickTimer != null)
+                tickTimer.Tick += TickTimer_Tick;
         }
     }
 
@@ -50,7 +47,7 @@ public sealed class ReloaderForm : Form
         // AFormFillerを起動する
         try
         {
-            if (Interaction.Command().ToString().Trim() == "JaJp")
+            if (Interaction.Command().Trim() == "JaJp")
             {
                 ProcessStartInfo pi = new ProcessStartInfo();
                 pi.UseShellExecute = true;
@@ -61,7 +58,7 @@ public sealed class ReloaderForm : Form
                 Process.Start(pi);
             }
         }
-        catch (Exception ex)
+        catch (Exception)
         {
             Interaction.MsgBox("インストールフォルダ直下から起動してください", MsgBoxStyle.Exclamation, "AFormFillerReloader");
         }
@@ -71,10 +68,8 @@ public sealed class ReloaderForm : Form
     }
 
     // 1秒ごとにイベントが入力される
-    private void TickTimer_Tick(System.Object sender, EventArgs e)
+    private void TickTimer_Tick(object sender, EventArgs e)
     {
-        int strSize;
-        byte[] buffer;
         lock (finishLock)
         {
             // ハンドルを1回取ったら、ほかの操作は無視する
@@ -85,8 +80,8 @@ public sealed class ReloaderForm : Form
             {
                 MemoryMappedFile mmf = MemoryMappedFile.OpenExisting("2BW5OmpHP0ACJ4Po7h6DafQTr8sslbt4");
                 MemoryMappedViewAccessor accesser = mmf.CreateViewAccessor();
-                strSize = checked((int)accesser.Capacity);
-                buffer = new byte[checked(strSize + 1)];
+                int strSize = checked((int)accesser.Capacity);
+                byte[] buffer = new byte[checked(strSize + 1)];
                 accesser.ReadArray(0, buffer, 0, strSize);
                 arg = Encoding.ASCII.GetString(buffer).TrimEnd('\0');
                 try
@@ -107,7 +102,7 @@ public sealed class ReloaderForm : Form
                         Thread.Sleep(3000);
                     }
                 }
-                catch (Exception ex)
+                catch (Exception)
                 {
                     if (arg == "VqmGWxLDDGQrKMSShDPIYo8ZsMp2L")
                         Interaction.MsgBox("インストールフォルダ直下から起動してください", MsgBoxStyle.Exclamation, "AFormFillerReloader");
@@ -116,7 +111,7 @@ public sealed class ReloaderForm : Form
                 }
                 Close();
             }
-            catch (Exception ex)
+            catch (Exception)
             {
             }
         }
