@@ -9,7 +9,7 @@ using Microsoft.VisualBasic.CompilerServices;
 [DebuggerNonUserCode]
 [HideModuleName]
 [GeneratedCode("System.Resources.Tools.StronglyTypedResourceBuilder", "4.0.0.0")]
-internal sealed class Resources2
+internal sealed class Resources
 {
     private static ResourceManager resourceMan;
     private static CultureInfo resourceCulture;
@@ -18,7 +18,7 @@ internal sealed class Resources2
     {
         if (object.ReferenceEquals(resourceMan, null))
         {
-            resourceMan = new ResourceManager("AFormFillerReloader.Resources", typeof(Resources2).Assembly);
+            resourceMan = new ResourceManager("AFormFillerReloader.Resources", typeof(Resources).Assembly);
         }
         return resourceMan;
     }
